@@ -1,4 +1,42 @@
+''' <summary>
+''' Form1 as the program shows it, on the lines and the device stand-in that stubs/start.sh runs:
+''' /dev/ttyUSB10 is the GPS line and /dev/ttyUSB11 the alarm line.
+''' </summary>
 Public Class Form1Tests
+    Private Shared Sub Pump(done As Func(Of Boolean))
+        Dim until As Date = Date.Now.AddSeconds(5)
+        While Not done() AndAlso Date.Now < until
+            Application.DoEvents()
+        End While
+    End Sub
+
+    ''' <summary>
+    ''' Shows Form1 with both ports open and the device's IP entered, runs the job, then closes the
+    ''' ports so that the listener threads end.
+    ''' </summary>
+    Private Shared Sub WithOpenPorts(job As Action(Of Form1))
+        Using form As New Form1
+            form.Show()
+            Try
+                form.ComPort_GPS.SelectedItem = "/dev/ttyUSB10"
+                form.ComPort_Alarm.SelectedItem = "/dev/ttyUSB11"
+                ' A port that is not listed would end in a MsgBox, which waits forever.
+                Assert.Equal("/dev/ttyUSB10", form.ComPort_GPS.SelectedItem)
+                Assert.Equal("/dev/ttyUSB11", form.ComPort_Alarm.SelectedItem)
+                form.buttGPS_Com.PerformClick()
+                form.buttAlarm_Com.PerformClick()
+                form.txtIPmsb.Text = "A"
+                form.txtIP2.Text = "B"
+                form.txtIP3.Text = "10"
+                form.txtIPlsb.Text = "20"
+                job(form)
+            Finally
+                If form.buttGPS_Com.Text = "Close" Then form.buttGPS_Com.PerformClick()
+                If form.buttAlarm_Com.Text = "Close" Then form.buttAlarm_Com.PerformClick()
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Start_shows_the_title_and_lists_the_serial_ports_in_both_boxes()
         Using form As New Form1
@@ -6,8 +44,63 @@ Public Class Form1Tests
             Application.DoEvents()
             Assert.Equal("ALLEDEX2_PcApp  Ver 02.00.00", form.Text)
             Dim names() As String = System.IO.Ports.SerialPort.GetPortNames()
+            Assert.Contains("/dev/ttyUSB10", names)
             Assert.Equal(names, form.ComPort_GPS.Items.Cast(Of String).ToArray())
             Assert.Equal(names, form.ComPort_Alarm.Items.Cast(Of String).ToArray())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Each_port_opens_and_closes()
+        WithOpenPorts(Sub(form)
+                          Assert.Equal("Close", form.buttGPS_Com.Text)
+                          Assert.Equal("Close", form.buttAlarm_Com.Text)
+                          form.buttGPS_Com.PerformClick()
+                          form.buttAlarm_Com.PerformClick()
+                          Assert.Equal("Open", form.buttGPS_Com.Text)
+                          Assert.Equal("Open", form.buttAlarm_Com.Text)
+                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Ip_fields_keep_one_uppercase_letter_or_digits()
+        Using form As New Form1
+            form.Show()
+            form.txtIPmsb.Text = "x7y"
+            form.txtIP2.Text = "B"
+            form.txtIP3.Text = "1a0"
+            form.txtIPlsb.Text = "255"
+            Assert.Equal("X", form.txtIPmsb.Text)
+            Assert.Equal("B", form.txtIP2.Text)
+            Assert.Equal("10", form.txtIP3.Text)
+            Assert.Equal("255", form.txtIPlsb.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Gps_send_is_answered_on_the_alarm_line()
+        WithOpenPorts(Sub(form)
+                          form.buttGPS_Snd.PerformClick()
+                          Pump(Function() form.lablAlarmRcv.Text <> "GPS is Sending Data...")
+                          Assert.Equal("Alarm RCV : PASS", form.lablAlarmRcv.Text)
+                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Alarm_send_is_answered_on_the_gps_line()
+        WithOpenPorts(Sub(form)
+                          form.buttAlarm_Snd.PerformClick()
+                          Pump(Function() form.lablGpsRcv.Text <> "Alarm is Sending Data...")
+                          Assert.Equal("GPS RCV : PASS", form.lablGpsRcv.Text)
+                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Read_dvcIP_shows_the_device_address()
+        WithOpenPorts(Sub(form)
+                          form.buttReadDvcIP.PerformClick()
+                          Pump(Function() form.lblDvcIP.Text <> "Device IP is Sending...")
+                          Assert.Equal("dvcIP : A.B.10.20", form.lblDvcIP.Text)
+                      End Sub)
     End Sub
 End Class
