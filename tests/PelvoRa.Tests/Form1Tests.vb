@@ -3,13 +3,6 @@
 ''' /dev/ttyUSB10 is the GPS line and /dev/ttyUSB11 the alarm line.
 ''' </summary>
 Public Class Form1Tests
-    Private Shared Sub Pump(done As Func(Of Boolean))
-        Dim until As Date = Date.Now.AddSeconds(5)
-        While Not done() AndAlso Date.Now < until
-            Application.DoEvents()
-        End While
-    End Sub
-
     ''' <summary>
     ''' Shows Form1 with both ports open and the device's IP entered, runs the job, then closes the
     ''' ports so that the listener threads end.
@@ -77,30 +70,34 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Clicks a send button on open ports and waits up to 5 s for the reply label to change from
+    ''' the status that the click set.
+    ''' </summary>
+    Private Shared Sub Send(button As Func(Of Form1, Button), reply As Func(Of Form1, Label), expected As String)
+        WithOpenPorts(Sub(form)
+                          button(form).PerformClick()
+                          Dim sending As String = reply(form).Text
+                          Dim until As Date = Date.Now.AddSeconds(5)
+                          While reply(form).Text = sending AndAlso Date.Now < until
+                              Application.DoEvents()
+                          End While
+                          Assert.Equal(expected, reply(form).Text)
+                      End Sub)
+    End Sub
+
     <Fact>
     Public Sub Gps_send_is_answered_on_the_alarm_line()
-        WithOpenPorts(Sub(form)
-                          form.buttGPS_Snd.PerformClick()
-                          Pump(Function() form.lablAlarmRcv.Text <> "GPS is Sending Data...")
-                          Assert.Equal("Alarm RCV : PASS", form.lablAlarmRcv.Text)
-                      End Sub)
+        Send(Function(f) f.buttGPS_Snd, Function(f) f.lablAlarmRcv, "Alarm RCV : PASS")
     End Sub
 
     <Fact>
     Public Sub Alarm_send_is_answered_on_the_gps_line()
-        WithOpenPorts(Sub(form)
-                          form.buttAlarm_Snd.PerformClick()
-                          Pump(Function() form.lablGpsRcv.Text <> "Alarm is Sending Data...")
-                          Assert.Equal("GPS RCV : PASS", form.lablGpsRcv.Text)
-                      End Sub)
+        Send(Function(f) f.buttAlarm_Snd, Function(f) f.lablGpsRcv, "GPS RCV : PASS")
     End Sub
 
     <Fact>
     Public Sub Read_dvcIP_shows_the_device_address()
-        WithOpenPorts(Sub(form)
-                          form.buttReadDvcIP.PerformClick()
-                          Pump(Function() form.lblDvcIP.Text <> "Device IP is Sending...")
-                          Assert.Equal("dvcIP : A.B.10.20", form.lblDvcIP.Text)
-                      End Sub)
+        Send(Function(f) f.buttReadDvcIP, Function(f) f.lblDvcIP, "dvcIP : A.B.10.20")
     End Sub
 End Class
