@@ -354,7 +354,12 @@ Public Class Form1
             If portGPS.IsOpen = False Then
                 ' Must be set before Open; 1024*1024*8 is 8,388,608 bytes.
                 portGPS.ReadBufferSize = 1024 * 1024 * 8
-                portGPS.Open()
+                Try
+                    portGPS.Open()
+                Catch ex As Exception
+                    MsgBox("comPort is bussy")
+                    Return
+                End Try
                 ' The listener starts only after Open, since it polls BytesToRead from its first
                 ' iteration.
                 listenGPS = New Thread(AddressOf listen_GPS)
@@ -393,7 +398,12 @@ Public Class Form1
             portAlarm = New SerialPort(ComPort_Alarm.SelectedItem, 19200, Parity.None, 8, StopBits.One)
             If portAlarm.IsOpen = False Then
                 portAlarm.ReadBufferSize = 1024 * 1024 * 8
-                portAlarm.Open()
+                Try
+                    portAlarm.Open()
+                Catch ex As Exception
+                    MsgBox("comPort is bussy")
+                    Return
+                End Try
                 listenAlarm = New Thread(AddressOf listen_Alarm)
                 listenAlarm.Start()
                 buttAlarm_Com.Text = "Close"
@@ -418,6 +428,13 @@ Public Class Form1
             buttAlarm_Com.Text = "Open"
             buttAlarm_Com.BackColor = Color.PaleVioletRed
         End If
+    End Sub
+    ''' <summary>
+    ''' Closes the ports that are still open, so that their listener threads end with the form.
+    ''' </summary>
+    Private Sub Form1_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If buttGPS_Com.Text = "Close" Then buttGPS_Com_Click(sender, e)
+        If buttAlarm_Com.Text = "Close" Then buttAlarm_Com_Click(sender, e)
     End Sub
     ''' <summary>
     ''' Waits without blocking the UI. Timer1 is a Windows Forms timer whose Tick fires only through

@@ -56,6 +56,18 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Closing_the_form_ends_the_listeners_of_open_ports()
+        WithOpenPorts(Sub(form)
+                          Dim listeners = {"listenGPS", "listenAlarm"}.Select(Function(name) CType(GetType(Form1).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Threading.Thread)).ToArray()
+                          form.Close()
+                          Dim ended As Boolean = listeners.All(Function(t) t.Join(2000))
+                          ' Without this a failing run would never end.
+                          If Not ended Then Array.ForEach(listeners, Sub(t) t.Abort())
+                          Assert.True(ended)
+                      End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Ip_fields_keep_one_uppercase_letter_or_digits()
         Using form As New Form1
             form.Show()
@@ -99,5 +111,47 @@ Public Class Form1Tests
     <Fact>
     Public Sub Read_dvcIP_shows_the_device_address()
         Send(Function(f) f.buttReadDvcIP, Function(f) f.lblDvcIP, "dvcIP : A.B.10.20")
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the button while a timer runs the action once, after the given time: inside the
+    ''' half-second wait of the send handlers, or after it, inside a MsgBox, which waits in its own
+    ''' loop.
+    ''' </summary>
+    Private Shared Sub ClickAndThen(button As Button, ms As Integer, action As Action)
+        Using timer As New Timer With {.Interval = ms}
+            AddHandler timer.Tick, Sub()
+                                       timer.Stop()
+                                       action()
+                                   End Sub
+            timer.Start()
+            button.PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the button and closes the MsgBox that is open after the given time; tells whether
+    ''' there was one.
+    ''' </summary>
+    Private Shared Function ShowsMessage(form As Form1, button As Button, ms As Integer) As Boolean
+        Dim message As Form = Nothing
+        ClickAndThen(button, ms, Sub()
+                                     message = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot form)
+                                     message?.Close()
+                                 End Sub)
+        Return message IsNot Nothing
+    End Function
+
+    <Fact>
+    Public Sub A_port_that_does_not_open_ends_in_a_message()
+        Using form As New Form1
+            form.Show()
+            For Each port In {(form.ComPort_GPS, form.buttGPS_Com), (form.ComPort_Alarm, form.buttAlarm_Com)}
+                port.Item1.Items.Add("/dev/ttyUSB99")
+                port.Item1.SelectedItem = "/dev/ttyUSB99"
+                Assert.True(ShowsMessage(form, port.Item2, 200))
+                Assert.Equal("Open", port.Item2.Text)
+            Next
+        End Using
     End Sub
 End Class
