@@ -160,6 +160,11 @@ Public Class Form1
         ' delay_ms pumps messages, so other clicks and incoming frames can be handled during this
         ' wait.
         delay_ms(500)
+        If IsDisposed Then Return
+        If portAlarm.IsOpen = False Then
+            MsgBox("comPort is not open")
+            Return
+        End If
         ip.ip_msb = Asc(txtIPmsb.Text)
         ip.ip_2 = Asc(txtIP2.Text)
         ip.ip_3 = Convert.ToByte(txtIP3.Text)
@@ -187,6 +192,11 @@ Public Class Form1
         lablAlarmRcv.Text = "GPS is Sending Data..."
         lablAlarmRcv.ForeColor = Color.Blue
         delay_ms(500)
+        If IsDisposed Then Return
+        If portGPS.IsOpen = False Then
+            MsgBox("comPort is not open")
+            Return
+        End If
         ip.ip_msb = Asc(txtIPmsb.Text)
         ip.ip_2 = Asc(txtIP2.Text)
         ip.ip_3 = Convert.ToByte(txtIP3.Text)
@@ -223,6 +233,11 @@ Public Class Form1
         lblDvcIP.Text = "Device IP is Sending..."
         lblDvcIP.ForeColor = Color.Blue
         delay_ms(500)
+        If IsDisposed Then Return
+        If portAlarm.IsOpen = False Then
+            MsgBox("comPort is not open")
+            Return
+        End If
         ' Set after the delay and just before writing, so a GPS frame that arrives during the wait
         ' is not taken as the address reply.
         ipRead_flag = True
@@ -439,12 +454,13 @@ Public Class Form1
     ''' <summary>
     ''' Waits without blocking the UI. Timer1 is a Windows Forms timer whose Tick fires only through
     ''' the message pump, which DoEvents keeps running. Handlers can re-enter during the wait.
+    ''' The wait also ends once the form is disposed, since Timer1 is disposed with it.
     ''' </summary>
     Public Sub delay_ms(del As Integer)
         Timer1.Interval = del
         Timer1.Start()
         delay_flag = True
-        While delay_flag = True
+        While delay_flag = True AndAlso Not IsDisposed
             Application.DoEvents()
         End While
     End Sub

@@ -154,4 +154,26 @@ Public Class Form1Tests
             Next
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Sends_on_a_closed_port_end_in_a_message()
+        Using form As New Form1
+            form.Show()
+            form.txtIPmsb.Text = "A"
+            form.txtIP2.Text = "B"
+            form.txtIP3.Text = "10"
+            form.txtIPlsb.Text = "20"
+            For Each button In {form.buttGPS_Snd, form.buttAlarm_Snd, form.buttReadDvcIP}
+                Assert.True(ShowsMessage(form, button, 1000))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Closing_the_form_during_a_send_ends_the_send()
+        WithOpenPorts(Sub(form)
+                          ClickAndThen(form.buttReadDvcIP, 200, AddressOf form.Close)
+                          Assert.True(form.IsDisposed)
+                      End Sub)
+    End Sub
 End Class
