@@ -91,7 +91,7 @@ Public Class Form1
                     alarm_rcvPktC = 0
                     alarm_rcvPkt_stat = False
                     Invoke(New MethodInvoker(AddressOf Check_alarmRcvPkt))
-                ElseIf alarm_rcvPkt_stat = True Then
+                ElseIf alarm_rcvPkt_stat = True AndAlso alarm_rcvPktC < 254 Then
                     alarm_rcvPkt(alarm_rcvPktC) = ch
                     alarm_rcvPktC += 1
                 ElseIf ch = 3 AndAlso alarm_lastByte(1) = 8 AndAlso alarm_lastByte(2) = 12 Then
@@ -297,7 +297,8 @@ Public Class Form1
     Private Sub TxtIP3_TextChanged(sender As Object, e As EventArgs) Handles txtIP3.TextChanged
         txtIP3.Text = TextBoxCode_number(txtIP3.Text)
         If Not (txtIP3.Text = "") Then
-            Dim str As Integer = Convert.ToInt32(txtIP3.Text)
+            Dim str As Integer
+            Integer.TryParse(txtIP3.Text, str)
             If (str = 0 OrElse str > 255) Then
                 MsgBox("value is not valid")
                 txtIP3.Text = ""
@@ -308,7 +309,8 @@ Public Class Form1
     Private Sub TxtIPlsb_TextChanged(sender As Object, e As EventArgs) Handles txtIPlsb.TextChanged
         txtIPlsb.Text = TextBoxCode_number(txtIPlsb.Text)
         If Not (txtIPlsb.Text = "") Then
-            Dim str As Integer = Convert.ToInt32(txtIPlsb.Text)
+            Dim str As Integer
+            Integer.TryParse(txtIPlsb.Text, str)
             If (str = 0 OrElse str > 255) Then
                 MsgBox("value is not valid")
                 txtIPlsb.Text = ""
