@@ -4,12 +4,24 @@
 ''' </summary>
 Public Class Form1Tests
     ''' <summary>
+    ''' Shows Form1 with the device's IP entered.
+    ''' </summary>
+    Private Shared Function ShownWithIp() As Form1
+        Dim form As New Form1
+        form.Show()
+        form.txtIPmsb.Text = "A"
+        form.txtIP2.Text = "B"
+        form.txtIP3.Text = "10"
+        form.txtIPlsb.Text = "20"
+        Return form
+    End Function
+
+    ''' <summary>
     ''' Shows Form1 with both ports open and the device's IP entered, runs the job, then closes the
     ''' ports so that the listener threads end.
     ''' </summary>
     Private Shared Sub WithOpenPorts(job As Action(Of Form1))
-        Using form As New Form1
-            form.Show()
+        Using form As Form1 = ShownWithIp()
             Try
                 form.ComPort_GPS.SelectedItem = "/dev/ttyUSB10"
                 form.ComPort_Alarm.SelectedItem = "/dev/ttyUSB11"
@@ -18,10 +30,6 @@ Public Class Form1Tests
                 Assert.Equal("/dev/ttyUSB11", form.ComPort_Alarm.SelectedItem)
                 form.buttGPS_Com.PerformClick()
                 form.buttAlarm_Com.PerformClick()
-                form.txtIPmsb.Text = "A"
-                form.txtIP2.Text = "B"
-                form.txtIP3.Text = "10"
-                form.txtIPlsb.Text = "20"
                 job(form)
             Finally
                 If form.buttGPS_Com.Text = "Close" Then form.buttGPS_Com.PerformClick()
@@ -157,12 +165,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Sends_on_a_closed_port_end_in_a_message()
-        Using form As New Form1
-            form.Show()
-            form.txtIPmsb.Text = "A"
-            form.txtIP2.Text = "B"
-            form.txtIP3.Text = "10"
-            form.txtIPlsb.Text = "20"
+        Using form As Form1 = ShownWithIp()
             For Each button In {form.buttGPS_Snd, form.buttAlarm_Snd, form.buttReadDvcIP}
                 Assert.True(ShowsMessage(form, button, 1000))
             Next
