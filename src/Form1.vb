@@ -6,7 +6,7 @@ Imports System.Threading
 ''' </summary>
 Public Class Form1
 
-    Private ReadOnly firewal As New Firewall2
+    Private ReadOnly firewall As New Firewall2
     Private WithEvents portGPS As New SerialPort
     Private WithEvents portAlarm As New SerialPort
     Private listenGPS, listenAlarm As Thread
@@ -44,8 +44,8 @@ Public Class Form1
                 Dim ch As Integer = portGPS.ReadByte
                 ' The first two footer bytes were already stored as payload, so only the last one
                 ' is added here.
-                If ch = firewal.MDM_FOOTER_FRM_3 AndAlso gps_lastByte(1) = firewal.MDM_FOOTER_FRM_2 AndAlso gps_lastByte(2) = firewal.MDM_FOOTER_FRM_1 AndAlso gps_rcvPkt_stat = True Then
-                    gps_rcvPkt(gps_rcvPktC) = firewal.MDM_FOOTER_FRM_3
+                If ch = firewall.MDM_FOOTER_FRM_3 AndAlso gps_lastByte(1) = firewall.MDM_FOOTER_FRM_2 AndAlso gps_lastByte(2) = firewall.MDM_FOOTER_FRM_1 AndAlso gps_rcvPkt_stat = True Then
+                    gps_rcvPkt(gps_rcvPktC) = firewall.MDM_FOOTER_FRM_3
                     gps_rcvPktC += 1
                     gps_rcvPktC = 0
                     gps_rcvPkt_stat = False
@@ -55,13 +55,13 @@ Public Class Form1
                 ElseIf gps_rcvPkt_stat = True AndAlso gps_rcvPktC < 45 Then
                     gps_rcvPkt(gps_rcvPktC) = ch
                     gps_rcvPktC += 1
-                ElseIf ch = firewal.MDM_HEADER_FRM_3 AndAlso gps_lastByte(1) = firewal.MDM_HEADER_FRM_2 AndAlso gps_lastByte(2) = firewal.MDM_HEADER_FRM_1 Then
+                ElseIf ch = firewall.MDM_HEADER_FRM_3 AndAlso gps_lastByte(1) = firewall.MDM_HEADER_FRM_2 AndAlso gps_lastByte(2) = firewall.MDM_HEADER_FRM_1 Then
                     gps_rcvPktC = 0
-                    gps_rcvPkt(gps_rcvPktC) = firewal.MDM_HEADER_FRM_1
+                    gps_rcvPkt(gps_rcvPktC) = firewall.MDM_HEADER_FRM_1
                     gps_rcvPktC += 1
-                    gps_rcvPkt(gps_rcvPktC) = firewal.MDM_HEADER_FRM_2
+                    gps_rcvPkt(gps_rcvPktC) = firewall.MDM_HEADER_FRM_2
                     gps_rcvPktC += 1
-                    gps_rcvPkt(gps_rcvPktC) = firewal.MDM_HEADER_FRM_3
+                    gps_rcvPkt(gps_rcvPktC) = firewall.MDM_HEADER_FRM_3
                     gps_rcvPktC += 1
                     gps_rcvPkt_stat = True
                 Else
@@ -121,7 +121,7 @@ Public Class Form1
     ''' </summary>
     Private Sub Check_gpsRcvPkt()
         Dim ret As Decr_Ret_t = Nothing
-        ret = firewal.Decr_start(gps_rcvPkt)
+        ret = firewall.Decr_start(gps_rcvPkt)
         If ret.err_ret = Firewall_ret_t.DECR_DONE Then
             If ipRead_flag = True Then
                 lblDvcIP.ForeColor = Color.Green
@@ -216,11 +216,11 @@ Public Class Form1
             gps_pktIndex = 10
         End If
         ' 7 is the number of payload bytes, pkt(0) to pkt(6).
-        ret = firewal.Encr_start(ip, gps_pktIndex, 7, pkt)
+        ret = firewall.Encr_start(ip, gps_pktIndex, 7, pkt)
         If ret = Firewall_ret_t.ENCR_DONE Then
             ' The encrypted frame is always 45 bytes, the same length at which the GPS listener
             ' caps incoming frames.
-            portGPS.Write(firewal.encr_buff, 0, 45)
+            portGPS.Write(firewall.encr_buff, 0, 45)
         Else
             ' Any result other than ENCR_DONE is reported as an invalid address, and nothing is
             ' sent.
