@@ -228,7 +228,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ButtReadDvcIP_Click_1(sender As Object, e As EventArgs) Handles buttReadDvcIP.Click
+    Private Sub buttReadDvcIP_Click(sender As Object, e As EventArgs) Handles buttReadDvcIP.Click
         Dim pkt(20) As Byte
         lblDvcIP.Text = "Device IP is Sending..."
         lblDvcIP.ForeColor = Color.Blue
