@@ -297,9 +297,9 @@ Public Class Form1
     Private Sub TxtIP3_TextChanged(sender As Object, e As EventArgs) Handles txtIP3.TextChanged
         txtIP3.Text = TextBoxCode_number(txtIP3.Text)
         If Not (txtIP3.Text = "") Then
-            Dim str As Integer
-            Integer.TryParse(txtIP3.Text, str)
-            If (str = 0 OrElse str > 255) Then
+            Dim value As Integer
+            Integer.TryParse(txtIP3.Text, value)
+            If (value = 0 OrElse value > 255) Then
                 MsgBox("value is not valid")
                 txtIP3.Text = ""
             End If
@@ -309,9 +309,9 @@ Public Class Form1
     Private Sub TxtIPlsb_TextChanged(sender As Object, e As EventArgs) Handles txtIPlsb.TextChanged
         txtIPlsb.Text = TextBoxCode_number(txtIPlsb.Text)
         If Not (txtIPlsb.Text = "") Then
-            Dim str As Integer
-            Integer.TryParse(txtIPlsb.Text, str)
-            If (str = 0 OrElse str > 255) Then
+            Dim value As Integer
+            Integer.TryParse(txtIPlsb.Text, value)
+            If (value = 0 OrElse value > 255) Then
                 MsgBox("value is not valid")
                 txtIPlsb.Text = ""
             End If
