@@ -120,8 +120,7 @@ Public Class Form1
     ''' read as an address.
     ''' </summary>
     Private Sub Check_gpsRcvPkt()
-        Dim ret As Decr_Ret_t = Nothing
-        ret = firewall.Decr_start(gps_rcvPkt)
+        Dim ret As Decr_Ret_t = firewall.Decr_start(gps_rcvPkt)
         If ret.err_ret = Firewall_ret_t.DECR_DONE Then
             If ipRead_flag = True Then
                 lblDvcIP.ForeColor = Color.Green
